@@ -432,11 +432,11 @@ Public Class Ribbon1
     End Sub
 
     Private Sub btnHumorKinds_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnHumorKinds.Click
-
+        Call mobjTools.DisplayHumorKinds()
     End Sub
 
     Private Sub btnHumorWDRules_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnHumorWDRules.Click
-
+        Call mobjTools.DisplayHumorWDRules()
     End Sub
 
     Private Sub btnStructuresSaveAs_Click(ByVal sender As Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
