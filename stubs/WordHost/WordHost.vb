@@ -86,6 +86,7 @@ Public Class WordHost
 
         Dim objDocument As Word.Document = mobjApp.ActiveDocument
         txtDocument.Text = objDocument.Range().Text.Replace(vbCr, vbNewLine)
+        txtDocument.Select(mobjApp.Selection.Start, mobjApp.Selection.End - mobjApp.Selection.Start)
         txtFootnotes.Text = "Footnotes:"
         For Each objNote As Word.Footnote In objDocument.Footnotes
             txtFootnotes.AppendText(vbNewLine & objDocument.Footnotes.IndexOf(objNote) + 1 & ". " & objNote.Range.Text &
