@@ -184,8 +184,12 @@ Public Class StoryPlannerLibrary
         End If
     End Sub
 
+    Private Function StructureFile(ByVal pstrName As String, ByVal pstrExt As String) As String
+        Return AppDataPath & "Structures\" & pstrName & "." & pstrExt
+    End Function
+
     Public Sub CreateStoryStructure(ByVal pobjApp As Word.Application, ByVal pstrStructure As String, ByVal pstrExt As String)
-        Call pobjApp.Documents.Add(Template:=AppDataPath & "Structures\" & pstrStructure & "." & pstrExt)
+        Call pobjApp.Documents.Add(Template:=StructureFile(pstrStructure, pstrExt))
     End Sub
 
     Public Sub SaveStructureAs(ByVal pobjApp As Word.Application, ByVal pstrExt As String)
@@ -194,7 +198,7 @@ Public Class StoryPlannerLibrary
     End Sub
 
     Friend Sub SaveStructureNamed(ByVal pobjApp As Word.Application, ByVal pstrName As String, ByVal pstrExt As String)
-        Call pobjApp.ActiveDocument.SaveAs2(FileName:=AppDataPath & "Structures\" & pstrName & "." & pstrExt)
+        Call pobjApp.ActiveDocument.SaveAs2(FileName:=StructureFile(pstrName, pstrExt))
     End Sub
 
     Public Sub DeleteStructure(ByVal pobjApp As Word.Application, ByVal pstrExt As String)
@@ -203,7 +207,7 @@ Public Class StoryPlannerLibrary
     End Sub
 
     Friend Sub DeleteStructureNamed(ByVal pstrName As String, ByVal pstrExt As String)
-        Dim strFile As String = AppDataPath & "Structures\" & pstrName & "." & pstrExt
+        Dim strFile As String = StructureFile(pstrName, pstrExt)
         If Not File.Exists(strFile) Then
             Call ShowText("Delete", "There is no structure named " & pstrName & ".")
         ElseIf MsgBox("Delete the structure " & pstrName & "?", MsgBoxStyle.YesNo, "Delete") = MsgBoxResult.Yes Then
