@@ -331,13 +331,13 @@ Public Class Ribbon1
                 If intPlots <> 0 Then
                     ReDim mddiPlots(intPlots - 1)
 
-                    For iCharDDL As Integer = 0 To intPlots - 1
-                        mddiPlots(iCharDDL) = Me.Factory.CreateRibbonDropDownItem
-                        With mddiPlots(iCharDDL)
-                            .Label = mobjTools.arrPlots(iCharDDL)
-                            .ScreenTip = mobjTools.arrPlots(iCharDDL)
-                            .SuperTip = "Inserts the Plot " & mobjTools.arrPlots(iCharDDL) & " into the structure."
-                            .Tag = mobjTools.arrPlots(iCharDDL) & " Plot"
+                    For iPlot As Integer = 0 To intPlots - 1
+                        mddiPlots(iPlot) = Me.Factory.CreateRibbonDropDownItem
+                        With mddiPlots(iPlot)
+                            .Label = mobjTools.arrPlots(iPlot)
+                            .ScreenTip = mobjTools.arrPlots(iPlot)
+                            .SuperTip = "Inserts the Plot " & mobjTools.arrPlots(iPlot) & " into the structure."
+                            .Tag = mobjTools.arrPlots(iPlot) & " Plot"
                         End With
                     Next
 
